@@ -1,0 +1,33 @@
+Option Strict Off
+Option Explicit On
+
+Partial Class UltraComboEditor
+    Inherits Infragistics.Win.UltraWinEditors.UltraComboEditor
+
+    'Component overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Component Designer.
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Component Designer.
+    'It can be modified using the Component Designer.
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.AlwaysInEditMode = True
+        Me.RightToLeft = System.Windows.Forms.RightToLeft.Yes
+        Me.Appearance.TextHAlign = Infragistics.Win.HAlign.Left
+    End Sub
+
+End Class
