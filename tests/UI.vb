@@ -1,0 +1,44 @@
+Imports System.Reflection
+
+''' <summary>
+''' Reaches the designer's Friend controls of a form or control, and answers the modal dialogs that
+''' a click opens, as a user would press their OK button.
+''' </summary>
+Public Module UI
+    Public Function Part(Of T)(ByVal Owner As Object, ByVal Name As String) As T
+        Return CType(Owner.GetType().GetProperty(Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(Owner), T)
+    End Function
+
+    ''' <summary>Runs Act; returns the text of each modal dialog it opened, after pressing OK on it.</summary>
+    Public Function Answer(ByVal Act As Action) As List(Of String)
+        Dim Texts As New List(Of String)
+        Dim Tick As New Timer With {.Interval = 100}
+        AddHandler Tick.Tick, Sub()
+                                  For Each Dialog As Form In Application.OpenForms.Cast(Of Form).Where(Function(F) F.Modal).ToList()
+                                      Dim Field = Dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                      Texts.Add(If(Field Is Nothing, Dialog.Text, CStr(Field.GetValue(Dialog))))
+                                      Dialog.AcceptButton.PerformClick()
+                                  Next
+                              End Sub
+        Tick.Start()
+        Try
+            Act()
+        Finally
+            Tick.Dispose()
+        End Try
+        Return Texts
+    End Function
+
+    Public Sub Raise(ByVal Target As Control, ByVal OnEvent As String, ByVal Args As EventArgs)
+        GetType(Control).GetMethod(OnEvent, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, New Object() {Args})
+    End Sub
+
+    Public Function NewFolder(ParamArray Files() As String) As String
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(Folder)
+        For Each Name As String In Files
+            File.WriteAllText(Path.Combine(Folder, Name), "")
+        Next
+        Return Folder
+    End Function
+End Module
