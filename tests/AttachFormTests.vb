@@ -1,26 +1,6 @@
-Imports AttachMultiData
-
 ''' <summary>Jobs A1-A6 and A8 through FrmAttachement.</summary>
 Public Class AttachFormTests
-    Implements IDisposable
-
-    Protected ReadOnly Frm As New FrmAttachement
-    Protected ReadOnly LV As ListView
-
-    Public Sub New()
-        Frm.Show()
-        LV = Part(Of ListView)(Frm, "LVData")
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Frm.Dispose()
-    End Sub
-
-    Protected Function AddFolder(ByVal Folder As String) As List(Of String)
-        Part(Of FolderBrowserDialog)(Frm, "FolderBrowserDialog1").SelectedPath = Folder
-        'The first dialog answered is the folder dialog itself.
-        Return Answer(Sub() Part(Of ToolStripMenuItem)(Frm, "TM1").PerformClick()).Skip(1).ToList()
-    End Function
+    Inherits FormTest
 
     Private Function Column(ByVal Index As Integer) As String()
         Return LV.Items.Cast(Of ListViewItem).Select(Function(I) I.SubItems(Index).Text).ToArray()

@@ -1,5 +1,7 @@
 Imports System.Reflection
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Reaches the designer's Friend controls of a form or control, and answers the modal dialogs that
 ''' a click opens, as a user would press their OK button.
@@ -42,3 +44,26 @@ Public Module UI
         Return Folder
     End Function
 End Module
+
+''' <summary>A FrmAttachement as the program opens it, closed after each test.</summary>
+Public MustInherit Class FormTest
+    Implements IDisposable
+
+    Protected ReadOnly Frm As New AttachMultiData.FrmAttachement
+    Protected ReadOnly LV As ListView
+
+    Public Sub New()
+        Frm.Show()
+        LV = Part(Of ListView)(Frm, "LVData")
+    End Sub
+
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        Frm.Dispose()
+    End Sub
+
+    Protected Function AddFolder(ByVal Folder As String) As List(Of String)
+        Part(Of FolderBrowserDialog)(Frm, "FolderBrowserDialog1").SelectedPath = Folder
+        'The first dialog answered is the folder dialog itself.
+        Return Answer(Sub() Part(Of ToolStripMenuItem)(Frm, "TM1").PerformClick()).Skip(1).ToList()
+    End Function
+End Class
