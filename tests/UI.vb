@@ -31,8 +31,9 @@ Public Module UI
         Return Texts
     End Function
 
-    Public Sub Raise(ByVal Target As Control, ByVal OnEvent As String, ByVal Args As EventArgs)
-        GetType(Control).GetMethod(OnEvent, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, New Object() {Args})
+    ''' <summary>Calls a control's protected On... method, as Windows Forms does when the event happens.</summary>
+    Public Sub Raise(ByVal Target As Control, ByVal OnEvent As String, ParamArray Args() As Object)
+        Target.GetType().GetMethod(OnEvent, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, Args)
     End Sub
 
     Public Function NewFolder(ParamArray Files() As String) As String

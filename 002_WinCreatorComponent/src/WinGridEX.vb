@@ -113,7 +113,7 @@ Public Class WinGridEX
     End Function
     Public Function MoveCellLast() As Boolean
         Try
-            Me.Col = Me.CurrentTable.Columns.Count()
+            Me.Col = Me.CurrentTable.Columns.Count() - 1
             Return True
         Catch ex As Exception
             Return False
