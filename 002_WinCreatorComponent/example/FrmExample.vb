@@ -64,7 +64,7 @@ Public Class FrmExample
             Return Answer("cell focus " & e.Column.Position, True)
         End Function
         Public Function ValidationDataWhenOneCellBeginEdit(ByVal e As Janus.Windows.GridEX.EditingCellEventArgs) As Boolean
-            Return Answer("begin edit " & e.Column.Position, True)
+            Return Answer("begin edit", True)
         End Function
         Public Function ValidationDataWhenOneCellEndEdit(ByVal e As Janus.Windows.GridEX.UpdatingCellEventArgs) As Boolean
             Return Answer("end edit", CStr(e.Value) <> "")

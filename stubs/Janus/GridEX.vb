@@ -58,18 +58,12 @@ End Class
 
 Public Class EditingCellEventArgs
     Inherits CancelEventArgs
-    Public ReadOnly Column As GridEXColumn
-    Public Sub New(ByVal Edited As GridEXColumn)
-        Column = Edited
-    End Sub
 End Class
 
 Public Class UpdatingCellEventArgs
     Inherits CancelEventArgs
-    Public ReadOnly Column As GridEXColumn
     Public ReadOnly Value As Object
-    Public Sub New(ByVal Edited As GridEXColumn, ByVal NewValue As Object)
-        Column = Edited
+    Public Sub New(ByVal NewValue As Object)
         Value = NewValue
     End Sub
 End Class
@@ -159,7 +153,7 @@ Public Class GridEX
     End Function
 
     Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)
-        Dim Args As New EditingCellEventArgs(New GridEXColumn(Columns(e.ColumnIndex)))
+        Dim Args As New EditingCellEventArgs
         RaiseEvent EditingCell(Me, Args)
         e.Cancel = Args.Cancel
         If Not e.Cancel AndAlso Rows(e.RowIndex).IsNewRow Then AddingIndex = e.RowIndex
@@ -170,7 +164,7 @@ Public Class GridEX
     Protected Overrides Sub OnCellValidating(ByVal e As DataGridViewCellValidatingEventArgs)
         MyBase.OnCellValidating(e)
         If IsCurrentCellInEditMode AndAlso Not Equals(e.FormattedValue, Me(e.ColumnIndex, e.RowIndex).FormattedValue) Then
-            Dim Args As New UpdatingCellEventArgs(New GridEXColumn(Columns(e.ColumnIndex)), e.FormattedValue)
+            Dim Args As New UpdatingCellEventArgs(e.FormattedValue)
             RaiseEvent UpdatingCell(Me, Args)
             If Args.Cancel Then
                 e.Cancel = True
