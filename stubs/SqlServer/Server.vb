@@ -76,8 +76,6 @@ Public Class Server
                             If Not Login(Net, Data) Then Exit Do
                         Case &H3 ' RPC
                             Send(Net, Rpc(Data))
-                        Case Else
-                            Send(Net, Done(&HFD, 0))
                     End Select
                     Data = ReadMessage(Net, Kind)
                 Loop
