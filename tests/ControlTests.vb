@@ -166,7 +166,6 @@ Public Class ControlTests
         If Grid.BeginEdit(True) Then
             Grid.EditingControl.Text = Text
             Grid.NotifyCurrentCellDirty(True)
-            Grid.EndEdit()
         End If
     End Sub
 
@@ -184,6 +183,7 @@ Public Class ControlTests
 
         Parent.Refused = "EndEdit"
         Edit(Grid, 1, 0, "99")
+        Grid.CurrentCell = Grid(1, 1)
         Assert.Equal("20", Grid(1, 0).Value)
         Parent.Refused = "RowEnd"
         Edit(Grid, 1, 0, "30")
