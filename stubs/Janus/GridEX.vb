@@ -121,8 +121,8 @@ Public Class GridEX
 
     ''' <summary>
     ''' Every move of the current cell passes here. A move to another column asks CurrentCellChanging;
-    ''' leaving a row whose values were edited, the open edit first kept, asks AddingRecord for a new row,
-    ''' else UpdatingRecord.
+    ''' leaving a row whose values were edited (an open edit is kept first) asks AddingRecord for a new
+    ''' row, else UpdatingRecord.
     ''' Cancel keeps the current cell.
     ''' </summary>
     Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
