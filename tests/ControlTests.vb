@@ -40,6 +40,13 @@ Public Class ControlTests
         Raise(Text, "OnColumnClick", New ColumnClickEventArgs(0))
         Assert.Equal({"9", "100", "10"}, Order(Text))
 
+        Dim Mixed = NewList(3, "10", "none", "9")
+        Raise(Mixed, "OnColumnClick", New ColumnClickEventArgs(0))
+        Mixed.Items.Add("none").Tag = "none"
+        Mixed.Items(1).Text = "1" : Mixed.Items(3).Text = "100"
+        Raise(Mixed, "OnColumnClick", New ColumnClickEventArgs(0))
+        Assert.Equal({"100", "10", "9", "1"}, Order(Mixed))
+
         Dim Still = NewList(3, "10", "9", "100")
         Still.AllowSorting = False
         Raise(Still, "OnColumnClick", New ColumnClickEventArgs(0))
@@ -117,6 +124,12 @@ Public Class ControlTests
         Assert.Equal(New Drawing.Point(54, 48), Panel.Location)
         Raise(Box, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 14, 3, 0))
         Assert.Equal(Drawing.Color.Gray, Box.HeaderAppearance.BackColor)
+
+        Box.MovableG = False
+        Box.HeaderAppearance.BackColor = Drawing.Color.Green
+        Raise(Box, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 10, 5, 0))
+        Raise(Box, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 10, 5, 0))
+        Assert.Equal(Drawing.Color.Green, Box.HeaderAppearance.BackColor)
     End Sub
 
     ''' <summary>The ParentObject of a grid: records each call and refuses the one named in Refused.</summary>

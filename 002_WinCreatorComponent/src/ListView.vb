@@ -43,12 +43,13 @@ Public Class ListView
     End Property
 
     Private Sub LvData_ColumnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles Me.ColumnClick
-        ' With sorting off, clicks keep the current sorter and order; any exception while sorting
-        ' is swallowed.
+        ' With sorting off, clicks keep the current sorter and order; an exception while sorting
+        ' is swallowed, and takes the sorter away and puts the direction back.
         If mAllowSorting Then
             'Set the ListViewItemSorter property to a new ListViewItemComparer 
             'object. Setting this property immediately sorts the 
             'ListView using the ListViewItemComparer object.
+            Dim OldSortValue As Sorting = SortValue
             Try
 
                 ' None and ASC both lead to descending, so the first click sorts descending and
@@ -64,7 +65,8 @@ Public Class ListView
                 End If
 
             Catch ex As Exception
-
+                SortValue = OldSortValue
+                Me.ListViewItemSorter = Nothing
             End Try
         End If
     End Sub
@@ -153,11 +155,22 @@ Public Class ListView
     Private MnuResizeAllColumnHeader As ToolStripMenuItem = Nothing
     Private MnuResizeAllColumnHeaderSeprator As ToolStripSeparator = Nothing
     ''' <summary>
+    ''' The empty strip that was given the ItemAdded and Opened handlers, so they can be taken off it.
+    ''' </summary>
+    Private HandledContextMenuStrip As ContextMenuStrip = Nothing
+    ''' <summary>
     ''' Runs on each assignment of ContextMenuStrip. With existing items the separator goes first,
     ''' then the entry. An empty strip gets the entry alone and a flag so the first open rebuilds it
-    ''' after any items added later.
+    ''' after any items added later. The entry, separator and handlers of an earlier strip leave it.
     ''' </summary>
     Private Sub ListView_ContextMenuStripChanged(sender As Object, e As EventArgs) Handles Me.ContextMenuStripChanged
+        If HandledContextMenuStrip IsNot Nothing Then
+            RemoveHandler HandledContextMenuStrip.ItemAdded, AddressOf Me.ContextMenuStrip_ItemAdded
+            RemoveHandler HandledContextMenuStrip.Opened, AddressOf Me.ContextMenuStrip_Opened
+            HandledContextMenuStrip = Nothing
+        End If
+        If MnuResizeAllColumnHeader IsNot Nothing Then MnuResizeAllColumnHeader.Dispose()
+        If MnuResizeAllColumnHeaderSeprator IsNot Nothing Then MnuResizeAllColumnHeaderSeprator.Dispose()
         If AllowAddToContextMenu() Then
             If Me.ContextMenuStrip IsNot Nothing Then
                 MnuResizeAllColumnHeader = RetMnuResizedColumnWidthHeader()
@@ -171,6 +184,7 @@ Public Class ListView
                     AddContextMenuAgain = True
                     AddHandler Me.ContextMenuStrip.ItemAdded, AddressOf Me.ContextMenuStrip_ItemAdded
                     AddHandler Me.ContextMenuStrip.Opened, AddressOf Me.ContextMenuStrip_Opened
+                    HandledContextMenuStrip = Me.ContextMenuStrip
                 End If
             End If
         Else

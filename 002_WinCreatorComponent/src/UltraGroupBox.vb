@@ -67,11 +67,13 @@ Public Class UltraGroupBox
     End Sub
 
     ''' <summary>
-    ''' Runs whether or not MovableG is set.
+    ''' Like MouseDown, does nothing unless MovableG is set, so colours never saved are not put back.
     ''' </summary>
     Private Sub UltraGroupBox_MouseUp(sender As Object, e As MouseEventArgs) Handles Me.MouseUp
-        HeaderAppearance.BackColor = DefaultHeaderColor
-        HeaderAppearance.ForeColor = DefaultHeaderForeColor
-        Parent.Cursor = Cursors.Default
+        If MovableG Then
+            HeaderAppearance.BackColor = DefaultHeaderColor
+            HeaderAppearance.ForeColor = DefaultHeaderForeColor
+            Parent.Cursor = Cursors.Default
+        End If
     End Sub
 End Class
