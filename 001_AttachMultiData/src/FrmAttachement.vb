@@ -34,27 +34,18 @@ Public Class FrmAttachement
 
     ''' <summary>
     ''' Looks through the MUICache value names, which are executable paths, for one whose data
-    ''' equals SoftName. It returns that executable's folder plus "\Database". If a key is missing,
+    ''' equals SoftName. It returns that executable's folder plus "\Database". If the key is missing,
     ''' OpenSubKey returns Nothing and the exception is swallowed, so the result stays "C:\".
     ''' </summary>
     Private Function GetSoftwareInstallation(ByVal SoftName As String) As String
         Dim PGetSoftwareInstallation As String = "C:\"
         Try
-            Dim val() As String = Registry.CurrentUser. _
-            OpenSubKey("Software"). _
-            OpenSubKey("Microsoft"). _
-            OpenSubKey("Windows"). _
-            OpenSubKey("ShellNoRoam"). _
-            OpenSubKey("MUICache").GetValueNames
+            Using MUICache As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\ShellNoRoam\MUICache")
+            Dim val() As String = MUICache.GetValueNames
 
             Dim Strvalue As Object
             For i As Integer = 0 To val.Length - 1
-                Strvalue = Registry.CurrentUser. _
-            OpenSubKey("Software"). _
-            OpenSubKey("Microsoft"). _
-            OpenSubKey("Windows"). _
-            OpenSubKey("ShellNoRoam"). _
-            OpenSubKey("MUICache").GetValue(val(i))
+                Strvalue = MUICache.GetValue(val(i))
                 If TypeOf (Strvalue) Is String Then
                     If Trim(CType(Strvalue, String)) = SoftName Then
                         ' A value name "C:\Tools\App.exe" with SoftName "App" gives
@@ -64,6 +55,7 @@ Public Class FrmAttachement
                     End If
                 End If
             Next
+            End Using
         Catch ex As Exception
 
         End Try
@@ -245,7 +237,7 @@ Public Class FrmAttachement
                 ";Initial Catalog=master;Persist Security Info=True;User ID=" & _
                 txtUserName.Text & _
                 ";Password=" & _
-                TxtPassword.Text
+                """" & TxtPassword.Text.Replace("""", """""") & """"
             ' No Password key is written, so the login is sent with an empty password.
             Case SqlConnectionMode.SqlAuthenticationWithOutPass
                 Return _
