@@ -41,20 +41,20 @@ Public Class FrmAttachement
         Dim PGetSoftwareInstallation As String = "C:\"
         Try
             Using MUICache As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\ShellNoRoam\MUICache")
-            Dim val() As String = MUICache.GetValueNames
+                Dim val() As String = MUICache.GetValueNames
 
-            Dim Strvalue As Object
-            For i As Integer = 0 To val.Length - 1
-                Strvalue = MUICache.GetValue(val(i))
-                If TypeOf (Strvalue) Is String Then
-                    If Trim(CType(Strvalue, String)) = SoftName Then
-                        ' A value name "C:\Tools\App.exe" with SoftName "App" gives
-                        ' "C:\Tools\Database".
-                        PGetSoftwareInstallation = RetDirectory(val(i), SoftName & ".exe") & "\Database"
-                        Exit For
+                Dim Strvalue As Object
+                For i As Integer = 0 To val.Length - 1
+                    Strvalue = MUICache.GetValue(val(i))
+                    If TypeOf (Strvalue) Is String Then
+                        If Trim(CType(Strvalue, String)) = SoftName Then
+                            ' A value name "C:\Tools\App.exe" with SoftName "App" gives
+                            ' "C:\Tools\Database".
+                            PGetSoftwareInstallation = RetDirectory(val(i), SoftName & ".exe") & "\Database"
+                            Exit For
+                        End If
                     End If
-                End If
-            Next
+                Next
             End Using
         Catch ex As Exception
 
