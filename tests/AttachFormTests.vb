@@ -32,7 +32,7 @@ Public Class AttachFormTests
     Public Sub RemoveSelectedRenumbersCheckedRowsAndIsDisabledWithoutSelection()
         AddFolder(NewFolder("A.mdf", "B.mdf", "C.mdf"))
         Dim Menu = Part(Of ContextMenuStrip)(Frm, "ContextMenuStrip1")
-        Dim Remove = Part(Of ToolStripMenuItem)(Frm, "TM2")
+        Dim Remove = Part(Of ToolStripMenuItem)(Frm, "MRemoveItem")
         Menu.Show(LV, 1, 1)
         Assert.False(Remove.Enabled)
         Menu.Close()
@@ -53,7 +53,7 @@ Public Class AttachFormTests
     Public Sub CheckAllNoneAndInvert()
         AddFolder(NewFolder("A.mdf", "B.mdf"))
         LV.Items(0).Checked = True
-        Part(Of ToolStripMenuItem)(Frm, "MRecersiveItem").PerformClick()
+        Part(Of ToolStripMenuItem)(Frm, "MReverseItem").PerformClick()
         Assert.Equal({False, True}, LV.Items.Cast(Of ListViewItem).Select(Function(I) I.Checked).ToArray())
         Part(Of ToolStripMenuItem)(Frm, "MAllItem").PerformClick()
         Assert.Equal(2, LV.CheckedItems.Count)

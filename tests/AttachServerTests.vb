@@ -6,7 +6,7 @@ Public Class AttachServerTests
 
     Public Sub New()
         Server.Start()
-        Part(Of TextBox)(Frm, "txtEnstancName").Text = "127.0.0.1," & Server.Port
+        Part(Of TextBox)(Frm, "txtInstanceName").Text = "127.0.0.1," & Server.Port
         Part(Of RadioButton)(Frm, "RDConnectSql").Checked = True
         Part(Of TextBox)(Frm, "txtUserName").Text = "sa"
         Part(Of TextBox)(Frm, "TxtPassword").Text = "Secret1"

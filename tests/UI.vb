@@ -65,6 +65,6 @@ Public MustInherit Class FormTest
     Protected Function AddFolder(ByVal Folder As String) As List(Of String)
         Part(Of FolderBrowserDialog)(Frm, "FolderBrowserDialog1").SelectedPath = Folder
         'The first dialog answered is the folder dialog itself.
-        Return Answer(Sub() Part(Of ToolStripMenuItem)(Frm, "TM1").PerformClick()).Skip(1).ToList()
+        Return Answer(Sub() Part(Of ToolStripMenuItem)(Frm, "MAddFolder").PerformClick()).Skip(1).ToList()
     End Function
 End Class

@@ -26,7 +26,7 @@ Partial Class FrmAttachement
         Me.RDConnectWindows = New System.Windows.Forms.RadioButton
         Me.RDConnectSql = New System.Windows.Forms.RadioButton
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
-        Me.txtEnstancName = New System.Windows.Forms.TextBox
+        Me.txtInstanceName = New System.Windows.Forms.TextBox
         Me.Label3 = New System.Windows.Forms.Label
         Me.GroupBox2 = New System.Windows.Forms.GroupBox
         Me.ChBlankPass = New System.Windows.Forms.CheckBox
@@ -42,10 +42,10 @@ Partial Class FrmAttachement
         Me.ColumnHeader4 = New System.Windows.Forms.ColumnHeader
         Me.ColumnHeader6 = New System.Windows.Forms.ColumnHeader
         Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
-        Me.TM1 = New System.Windows.Forms.ToolStripMenuItem
-        Me.TM2 = New System.Windows.Forms.ToolStripMenuItem
+        Me.MAddFolder = New System.Windows.Forms.ToolStripMenuItem
+        Me.MRemoveItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator
-        Me.MRecersiveItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.MReverseItem = New System.Windows.Forms.ToolStripMenuItem
         Me.MDeAllItem = New System.Windows.Forms.ToolStripMenuItem
         Me.MAllItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
@@ -112,7 +112,7 @@ Partial Class FrmAttachement
         'GroupBox1
         '
         Me.GroupBox1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.GroupBox1.Controls.Add(Me.txtEnstancName)
+        Me.GroupBox1.Controls.Add(Me.txtInstanceName)
         Me.GroupBox1.Controls.Add(Me.Label3)
         Me.GroupBox1.Controls.Add(Me.RDConnectSql)
         Me.GroupBox1.Controls.Add(Me.RDConnectWindows)
@@ -124,17 +124,17 @@ Partial Class FrmAttachement
         Me.GroupBox1.TabIndex = 2
         Me.GroupBox1.TabStop = False
         '
-        'txtEnstancName
+        'txtInstanceName
         '
-        Me.txtEnstancName.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.txtInstanceName.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.txtEnstancName.Location = New System.Drawing.Point(241, 71)
-        Me.txtEnstancName.Name = "txtEnstancName"
-        Me.txtEnstancName.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.txtEnstancName.Size = New System.Drawing.Size(134, 21)
-        Me.txtEnstancName.TabIndex = 4
-        Me.txtEnstancName.Text = "(LOCAL)"
-        Me.txtEnstancName.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
+        Me.txtInstanceName.Location = New System.Drawing.Point(241, 71)
+        Me.txtInstanceName.Name = "txtInstanceName"
+        Me.txtInstanceName.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.txtInstanceName.Size = New System.Drawing.Size(134, 21)
+        Me.txtInstanceName.TabIndex = 4
+        Me.txtInstanceName.Text = "(LOCAL)"
+        Me.txtInstanceName.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         '
         'Label3
         '
@@ -267,36 +267,36 @@ Partial Class FrmAttachement
         'ContextMenuStrip1
         '
         Me.ContextMenuStrip1.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TM1, Me.TM2, Me.ToolStripSeparator3, Me.MRecersiveItem, Me.MDeAllItem, Me.MAllItem})
+        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MAddFolder, Me.MRemoveItem, Me.ToolStripSeparator3, Me.MReverseItem, Me.MDeAllItem, Me.MAllItem})
         Me.ContextMenuStrip1.Name = "ContextMenuStrip1"
         Me.ContextMenuStrip1.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
         Me.ContextMenuStrip1.RightToLeft = System.Windows.Forms.RightToLeft.Yes
         Me.ContextMenuStrip1.Size = New System.Drawing.Size(244, 120)
         '
-        'TM1
+        'MAddFolder
         '
-        Me.TM1.Name = "TM1"
-        Me.TM1.Size = New System.Drawing.Size(243, 22)
-        Me.TM1.Text = "افزودن پوشه فايل mdf"
+        Me.MAddFolder.Name = "MAddFolder"
+        Me.MAddFolder.Size = New System.Drawing.Size(243, 22)
+        Me.MAddFolder.Text = "افزودن پوشه فايل mdf"
         '
-        'TM2
+        'MRemoveItem
         '
-        Me.TM2.Name = "TM2"
-        Me.TM2.Size = New System.Drawing.Size(243, 22)
-        Me.TM2.Text = "حذف فايل مورد نظر"
+        Me.MRemoveItem.Name = "MRemoveItem"
+        Me.MRemoveItem.Size = New System.Drawing.Size(243, 22)
+        Me.MRemoveItem.Text = "حذف فايل مورد نظر"
         '
         'ToolStripSeparator3
         '
         Me.ToolStripSeparator3.Name = "ToolStripSeparator3"
         Me.ToolStripSeparator3.Size = New System.Drawing.Size(240, 6)
         '
-        'MRecersiveItem
+        'MReverseItem
         '
-        Me.MRecersiveItem.Name = "MRecersiveItem"
-        Me.MRecersiveItem.ShortcutKeys = CType(((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Shift) _
+        Me.MReverseItem.Name = "MReverseItem"
+        Me.MReverseItem.ShortcutKeys = CType(((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Shift) _
                     Or System.Windows.Forms.Keys.R), System.Windows.Forms.Keys)
-        Me.MRecersiveItem.Size = New System.Drawing.Size(243, 22)
-        Me.MRecersiveItem.Text = "معكوس گزينه ها"
+        Me.MReverseItem.Size = New System.Drawing.Size(243, 22)
+        Me.MReverseItem.Text = "معكوس گزينه ها"
         '
         'MDeAllItem
         '
@@ -446,8 +446,8 @@ Partial Class FrmAttachement
     Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents TM1 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents TM2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MAddFolder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MRemoveItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
     Friend WithEvents ColumnHeader5 As System.Windows.Forms.ColumnHeader
     Friend WithEvents GBEdit As System.Windows.Forms.GroupBox
@@ -459,11 +459,11 @@ Partial Class FrmAttachement
     Friend WithEvents ColumnHeader6 As System.Windows.Forms.ColumnHeader
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
     Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents MRecersiveItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MReverseItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MDeAllItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MAllItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PrgDetail As System.Windows.Forms.ProgressBar
-    Friend WithEvents txtEnstancName As System.Windows.Forms.TextBox
+    Friend WithEvents txtInstanceName As System.Windows.Forms.TextBox
     Friend WithEvents Label3 As System.Windows.Forms.Label
 
 End Class

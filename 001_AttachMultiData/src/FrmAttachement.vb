@@ -38,7 +38,7 @@ Public Class FrmAttachement
     ''' OpenSubKey returns Nothing and the exception is swallowed, so the result stays "C:\".
     ''' </summary>
     Private Function GetSoftwareInstallation(ByVal SoftName As String) As String
-        Dim PGetSoftwareInstallation As String = "C:\"
+        Dim InstallationPath As String = "C:\"
         Try
             Using MUICache As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\ShellNoRoam\MUICache")
                 Dim val() As String = MUICache.GetValueNames
@@ -50,7 +50,7 @@ Public Class FrmAttachement
                         If Trim(CType(Strvalue, String)) = SoftName Then
                             ' A value name "C:\Tools\App.exe" with SoftName "App" gives
                             ' "C:\Tools\Database".
-                            PGetSoftwareInstallation = RetDirectory(val(i), SoftName & ".exe") & "\Database"
+                            InstallationPath = RetDirectory(val(i), SoftName & ".exe") & "\Database"
                             Exit For
                         End If
                     End If
@@ -59,7 +59,7 @@ Public Class FrmAttachement
         Catch ex As Exception
 
         End Try
-        Return PGetSoftwareInstallation
+        Return InstallationPath
     End Function
 
     Public Function RetDirectory(ByVal Path As String, ByVal FileName As String) As String
@@ -69,7 +69,7 @@ Public Class FrmAttachement
             If Len(Path) > Len(FileName) And Len(Path) > 0 And Len(FileName) > 0 Then
                 ' Cuts FileName's length plus one separator off the end by length only; the tail
                 ' text is not compared. "C:\Tools\App.exe" with "App.exe" gives "C:\Tools".
-                Path = CStr(New String(CType(Path, Char()), 0, Path.Length - FileName.Length - 1))
+                Path = New String(CType(Path, Char()), 0, Path.Length - FileName.Length - 1)
                 Return Path
             Else
                 Return ""
@@ -83,7 +83,7 @@ Public Class FrmAttachement
     ''' Never throws. Any failure comes back as Result False with the exception message in Obj.
     ''' </summary>
     Private Function AttacheDatabase(ByVal ConnectionString As String, ByVal Path As String, ByVal MdfFile As String, ByVal LdfFile As String, ByVal DbName As String) As ResultBack
-        Dim PAttacheDatabase As New ResultBack
+        Dim result As New ResultBack
         Dim mobjSqlConnection As New SqlClient.SqlConnection
         Dim mobjSqlCommand As New SqlClient.SqlCommand
         Try
@@ -107,22 +107,22 @@ Public Class FrmAttachement
             mobjSqlCommand.ExecuteNonQuery()
             ' Closed here on success. The Finally block also closes it when Open or Execute threw.
             mobjSqlConnection.Close()
-            PAttacheDatabase.Result = True
+            result.Result = True
         Catch ex As Exception
-            PAttacheDatabase.Result = False
-            PAttacheDatabase.Obj = ex.Message
+            result.Result = False
+            result.Obj = ex.Message
         Finally
             If mobjSqlConnection.State = ConnectionState.Open Then
                 mobjSqlConnection.Close()
             End If
         End Try
-        Return PAttacheDatabase
+        Return result
     End Function
     ''' <summary>
     ''' Attaches with the data file only, so the server has to resolve the log itself.
     ''' </summary>
     Private Function AttacheDatabaseWithOutLDFFile(ByVal ConnectionString As String, ByVal Path As String, ByVal MdfFile As String, ByVal DbName As String) As ResultBack
-        Dim PAttacheDatabase As New ResultBack
+        Dim result As New ResultBack
         Dim mobjSqlConnection As New SqlClient.SqlConnection
         Dim mobjSqlCommand As New SqlClient.SqlCommand
         Try
@@ -143,16 +143,16 @@ Public Class FrmAttachement
             mobjSqlConnection.Open()
             mobjSqlCommand.ExecuteNonQuery()
             mobjSqlConnection.Close()
-            PAttacheDatabase.Result = True
+            result.Result = True
         Catch ex As Exception
-            PAttacheDatabase.Result = False
-            PAttacheDatabase.Obj = ex.Message
+            result.Result = False
+            result.Obj = ex.Message
         Finally
             If mobjSqlConnection.State = ConnectionState.Open Then
                 mobjSqlConnection.Close()
             End If
         End Try
-        Return PAttacheDatabase
+        Return result
     End Function
 
     ''' <summary>
@@ -160,28 +160,27 @@ Public Class FrmAttachement
     ''' string is returned if there is no backslash, and "" if it ends with one.
     ''' </summary>
     Private Function GetFileNameFromPath(ByVal Path As String) As String
-        Dim PGetFileNameFromPath As String = ""
+        Dim FileName As String = ""
         For i As Integer = (Path.Length - 1) To 0 Step -1
             If New String(CType(Path, Char()), i, 1) = "\" Then
-                Return PGetFileNameFromPath
+                Return FileName
             Else
-                PGetFileNameFromPath = New String(CType(Path, Char()), i, 1) & PGetFileNameFromPath
+                FileName = New String(CType(Path, Char()), i, 1) & FileName
             End If
         Next
-        Return PGetFileNameFromPath
+        Return FileName
     End Function
     ''' <summary>
     ''' Returns the text before the last backslash, for example "C:\a\b.mdf" gives "C:\a". It
     ''' returns "" if there is no backslash.
     ''' </summary>
     Private Function GetPathOnlyFromPath(ByVal Path As String) As String
-        Dim PGetPathOnlyFromPath As String = ""
         For i As Integer = (Path.Length - 1) To 0 Step -1
             If New String(CType(Path, Char()), i, 1) = "\" Then
                 Return New String(CType(Path, Char()), 0, i)
             End If
         Next
-        Return PGetPathOnlyFromPath
+        Return ""
     End Function
 
     ''' <summary>
@@ -233,7 +232,7 @@ Public Class FrmAttachement
             Case SqlConnectionMode.SqlAuthenticationWithPass
                 Return _
                 "Data Source=" & _
-                txtEnstancName.Text & _
+                txtInstanceName.Text & _
                 ";Initial Catalog=master;Persist Security Info=True;User ID=" & _
                 txtUserName.Text & _
                 ";Password=" & _
@@ -242,13 +241,13 @@ Public Class FrmAttachement
             Case SqlConnectionMode.SqlAuthenticationWithOutPass
                 Return _
                 "Data Source=" & _
-                txtEnstancName.Text & _
+                txtInstanceName.Text & _
                 ";Initial Catalog=master;Persist Security Info=True;User ID=" & _
                 txtUserName.Text
             Case SqlConnectionMode.WindowsOnly
                 Return _
                 "Data Source=" & _
-                txtEnstancName.Text & _
+                txtInstanceName.Text & _
                 ";Initial Catalog=master;Integrated Security=True"
             Case SqlConnectionMode.NoneConnection
                 Return ""
@@ -396,22 +395,22 @@ Public Class FrmAttachement
     ''' Scans only the chosen folder, without subfolders. New rows are numbered on from the count of
     ''' checked rows, not all rows.
     ''' </summary>
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TM1.Click
+    Private Sub MAddFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MAddFolder.Click
         If FolderBrowserDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Dim FilePath As String = FolderBrowserDialog1.SelectedPath
             Dim files() As String = Directory.GetFiles(FilePath, "*.mdf", SearchOption.TopDirectoryOnly)
             If (files.Length > 0) Then
-                Dim ColumnCount As Integer = LVData.CheckedItems.Count
+                Dim RowNumber As Integer = LVData.CheckedItems.Count
                 Dim Item As ListViewItem
                 Dim DBName As String = ""
                 Dim FInfo As FileInfo
-                Dim IsLog As Boolean = False
+                Dim HasDataSuffix As Boolean = False
                 For Each File As String In files
-                    IsLog = False
-                    ColumnCount = ColumnCount + 1
+                    HasDataSuffix = False
+                    RowNumber = RowNumber + 1
                     FInfo = New System.IO.FileInfo(File)
                     Item = New ListViewItem
-                    Item.Text = ColumnCount
+                    Item.Text = RowNumber
                     DBName = FInfo.Name
                     ' "Sales_Data.mdf" gives database name "Sales" and log "Sales_Log.Ldf".
                     ' "Sales.mdf" gives "Sales" and "Sales.Ldf". A name no longer than the suffix
@@ -424,12 +423,12 @@ Public Class FrmAttachement
                     If DBName.Length > 5 Then
                         If DBName.Substring(DBName.Length - 5, 5).ToLower = "_data" Then
                             DBName = DBName.Substring(0, DBName.Length - 5)
-                            IsLog = True
+                            HasDataSuffix = True
                         End If
                     End If
                     Item.SubItems.Add(DBName)
                     Item.SubItems.Add(FInfo.Name)
-                    If IsLog Then
+                    If HasDataSuffix Then
                         Item.SubItems.Add(DBName & "_Log.Ldf")
                     Else
                         Item.SubItems.Add(DBName & ".Ldf")
@@ -451,14 +450,14 @@ Public Class FrmAttachement
 
     Private Sub ContextMenuStrip1_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip1.Opening
         If LVData.SelectedItems.Count = 0 Then
-            TM2.Enabled = False
+            MRemoveItem.Enabled = False
         Else
-            TM2.Enabled = True
+            MRemoveItem.Enabled = True
         End If
 
     End Sub
 
-    Private Sub TM2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TM2.Click
+    Private Sub MRemoveItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MRemoveItem.Click
         If LVData.SelectedItems.Count > 0 Then
             For Each TmpItem As ListViewItem In LVData.SelectedItems
                 TmpItem.Remove()
@@ -539,7 +538,7 @@ Public Class FrmAttachement
         End If
     End Sub
 
-    Private Sub MReItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MRecersiveItem.Click
+    Private Sub MReverseItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MReverseItem.Click
         If LVData.CheckBoxes Then
             For i As Integer = 0 To LVData.Items.Count - 1
                 LVData.Items(i).Checked = Not LVData.Items(i).Checked
