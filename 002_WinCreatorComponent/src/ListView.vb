@@ -42,7 +42,7 @@ Public Class ListView
         End Set
     End Property
 
-    Private Sub LvData_ColumnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles Me.ColumnClick
+    Private Sub ListView_ColumnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles Me.ColumnClick
         ' With sorting off, clicks keep the current sorter and order; an exception while sorting
         ' is swallowed, and takes the sorter away and puts the direction back.
         If mAllowSorting Then
@@ -220,7 +220,7 @@ Public Class ListView
         ConResizeAllColumnHeader.Name = "MnuResizeAllColumnHeader"
         ' Ctrl+W is handled through the list's ContextMenuStrip while the list has focus, so it
         ' works without opening the menu.
-        ConResizeAllColumnHeader.ShortcutKeys = CType(Keys.Control Or Keys.W, Keys)
+        ConResizeAllColumnHeader.ShortcutKeys = Keys.Control Or Keys.W
         ConResizeAllColumnHeader.ShowShortcutKeys = True
         AddHandler ConResizeAllColumnHeader.Click, AddressOf Me.MnuResizeAllColumn_Header_Click
         Return ConResizeAllColumnHeader
