@@ -19,18 +19,18 @@ Public Class UltraGroupBox
         InitializeComponent()
 
     End Sub
-    Private AvMovable As Boolean = True
+    Private mMovableG As Boolean = True
     Public Property MovableG() As Boolean
         Get
-            Return AvMovable
+            Return mMovableG
         End Get
         Set(ByVal value As Boolean)
-            AvMovable = value
+            mMovableG = value
         End Set
     End Property
 
-    Dim tempx As Integer
-    Dim tempy As Integer
+    Dim DownX As Integer
+    Dim DownY As Integer
 
     Dim DefaultHeaderForeColor As System.Drawing.Color
     Dim DefaultHeaderColor As Color
@@ -47,8 +47,8 @@ Public Class UltraGroupBox
             DefaultHeaderForeColor = HeaderAppearance.ForeColor
             HeaderAppearance.BackColor = DownHeaderColor
             HeaderAppearance.ForeColor = DownHeaderForeColor
-            tempx = e.X
-            tempy = e.Y
+            DownX = e.X
+            DownY = e.Y
             Parent.Cursor = Cursors.NoMove2D
         End If
     End Sub
@@ -60,8 +60,8 @@ Public Class UltraGroupBox
     Private Sub UltraGroupBox_MouseMove(sender As Object, e As MouseEventArgs) Handles Me.MouseMove
         If e.Button = Windows.Forms.MouseButtons.Left And MovableG Then
             ' Parent must not be Nothing; Left and Top are set as two separate moves.
-            Parent.Location = New System.Drawing.Point(Parent.Left - (tempx - e.X), Parent.Top)
-            Parent.Location = New System.Drawing.Point(Parent.Left, Parent.Top - (tempy - e.Y))
+            Parent.Location = New System.Drawing.Point(Parent.Left - (DownX - e.X), Parent.Top)
+            Parent.Location = New System.Drawing.Point(Parent.Left, Parent.Top - (DownY - e.Y))
         End If
 
     End Sub

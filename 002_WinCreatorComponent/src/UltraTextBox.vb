@@ -13,8 +13,7 @@ Public Class UltraTextBox
                 e.SuppressKeyPress = True
                 ' Assigning Text moves the caret, so its position is saved first.
                 Dim currentCursorPosition As Integer = sender.SelectionStart
-                Dim strText As String = sender.Text
-                sender.Text = strText.Insert(sender.SelectionStart, vbCrLf)
+                sender.Text = sender.Text.Insert(sender.SelectionStart, vbCrLf)
                 ' vbCrLf is two characters, so a caret at 5 ends up at 7, just after the break.
                 sender.SelectionStart = currentCursorPosition + 2
             End If
